@@ -506,7 +506,6 @@ Namespace ASP
             UpdatePanel2 = panel
             panel.ContentTemplate = New CompiledTemplateBuilder(New BuildTemplateMethod(AddressOf __BuildControl__control10))
             panel.ID = "UpdatePanel2"
-            CType(panel, IAttributeAccessor).SetAttribute("style", "width: 100%; height : 100%; box-sizing: border-box;")
             Return panel
         End Function
 
