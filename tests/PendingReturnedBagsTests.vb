@@ -75,8 +75,10 @@ Public Class PendingReturnedBagsTests
         PostBack(fields)
     End Sub
 
-    Private Shared Function Row(ByVal columns As String, ByVal tables As String) As String
-        Return Sql("SELECT concat_ws('|', " & columns & ") FROM " & tables).ToString()
+    ' The given columns of a return, its stock row and its component row, joined by |.
+    Private Shared Function BagRow(ByVal columns As String, ByVal slno As Integer) As String
+        Return Sql("SELECT concat_ws('|', " & columns & ") FROM brc_bagreturn JOIN bcsd_componentstock USING (bcsd_finalbagno) " &
+                   "JOIN bbcm_bagcomponent USING (bcsd_finalbagno) WHERE brc_slno = @p0", slno).ToString()
     End Function
 
     <Fact>
@@ -138,8 +140,8 @@ Public Class PendingReturnedBagsTests
         Assert.Contains("ShowError('Info','Updated Successfully ');", page)
         Assert.DoesNotContain("id=""divRemarks""", page)
         Assert.DoesNotContain("data-bgno='BB1'", page)
-        Assert.Equal("N|Seal intact|LT02|USR1|HO1|t", Row("brc_recvdbagstatus, brc_recvdremarks, lt_code, brc_markuscode, mh_code, brc_recvddate > now() - interval '1 minute'", "brc_bagreturn WHERE brc_slno = 1"))
-        Assert.Equal("N|F|T|F", Row("bcsd_issuedstatus, bbcm_issue, bbcm_return, bbcm_unuseful", "bcsd_componentstock JOIN bbcm_bagcomponent USING (bcsd_finalbagno) WHERE bcsd_finalbagno = 'BB1'"))
+        Assert.Equal("N|Seal intact|LT02|USR1|HO1|t|N|F|T|F", BagRow("brc_recvdbagstatus, brc_recvdremarks, lt_code, brc_markuscode, mh_code, " &
+                     "brc_recvddate > now() - interval '1 minute', bcsd_issuedstatus, bbcm_issue, bbcm_return, bbcm_unuseful", 1))
     End Sub
 
     <Theory>
@@ -150,7 +152,7 @@ Public Class PendingReturnedBagsTests
         SignIn()
         Accept("1", "BB1", "R")
         Save("LT01", status)
-        Assert.Equal(status & "|" & status & "|F|F|T", Row("brc_recvdbagstatus, bcsd_issuedstatus, bbcm_issue, bbcm_return, bbcm_unuseful", "brc_bagreturn JOIN bcsd_componentstock USING (bcsd_finalbagno) JOIN bbcm_bagcomponent USING (bcsd_finalbagno) WHERE brc_slno = 1"))
+        Assert.Equal(status & "|" & status & "|F|F|T", BagRow("brc_recvdbagstatus, bcsd_issuedstatus, bbcm_issue, bbcm_return, bbcm_unuseful", 1))
     End Sub
 
     <Fact>
@@ -160,7 +162,7 @@ Public Class PendingReturnedBagsTests
         Assert.Contains("<select name=""drpstatus"" id=""drpstatus"" class=""aspNetDisabled""", page)
         Assert.Contains("<option selected=""selected"" value=""U"">Unuseful</option>", page)
         Save("LT01", Nothing)
-        Assert.Equal("U|U|T", Row("brc_recvdbagstatus, bcsd_issuedstatus, bbcm_unuseful", "brc_bagreturn JOIN bcsd_componentstock USING (bcsd_finalbagno) JOIN bbcm_bagcomponent USING (bcsd_finalbagno) WHERE brc_slno = 2"))
+        Assert.Equal("U|U|T", BagRow("brc_recvdbagstatus, bcsd_issuedstatus, bbcm_unuseful", 2))
     End Sub
 
     <Fact>
@@ -169,8 +171,7 @@ Public Class PendingReturnedBagsTests
         Accept("1", "BB1", "R")
         Save("", "N")
         Assert.Contains("ShowError('Warning','Please select received person from the list ');", page)
-        Assert.Equal("I", Row("bcsd_issuedstatus", "bcsd_componentstock WHERE bcsd_finalbagno = 'BB1'"))
-        Assert.Equal("", Row("brc_recvdbagstatus", "brc_bagreturn WHERE brc_slno = 1"))
+        Assert.Equal("pending|I", BagRow("coalesce(brc_recvdbagstatus, 'pending'), bcsd_issuedstatus", 1))
     End Sub
 
     <Fact>
@@ -180,7 +181,7 @@ Public Class PendingReturnedBagsTests
         Sql("UPDATE brc_bagreturn SET brc_recvdbagstatus = 'D' WHERE brc_slno = @p0", 1)
         Save("LT01", "N")
         Assert.Contains("ShowError('Warning','Sorry, Unable to save...Something went wrong ');", page)
-        Assert.Equal("D|I|T", Row("brc_recvdbagstatus, bcsd_issuedstatus, bbcm_issue", "brc_bagreturn JOIN bcsd_componentstock USING (bcsd_finalbagno) JOIN bbcm_bagcomponent USING (bcsd_finalbagno) WHERE brc_slno = 1"))
+        Assert.Equal("D|I|T", BagRow("brc_recvdbagstatus, bcsd_issuedstatus, bbcm_issue", 1))
     End Sub
 
     <Fact>
