@@ -82,6 +82,7 @@ Partial Class BloodBank_PendingReturnedBags
     Private Sub clear()
         txtremarks.InnerText = ""
         txtLabTech.Value = ""
+        hidLabTech.Value = ""
     End Sub
     Private Sub saveRemarks()
         Dim objDtl As New BloodBankBLL

@@ -168,8 +168,10 @@ Public Class PendingReturnedBagsTests
     <Fact>
     Public Sub Save_WithoutLabTechnicianPicked_WarnsAndSavesNothing()
         SignIn()
+        Accept("2", "BB2", "SC")
+        Save("LT02", Nothing)
         Accept("1", "BB1", "R")
-        Save("", "N")
+        Save(Regex.Match(page, "id=""hidLabTech""[^>]*?(?:value=""(\w*)"")?\s*/>").Groups(1).Value, "N")
         Assert.Contains("ShowError('Warning','Please select received person from the list ');", page)
         Assert.Equal("pending|I", BagRow("coalesce(brc_recvdbagstatus, 'pending'), bcsd_issuedstatus", 1))
     End Sub
