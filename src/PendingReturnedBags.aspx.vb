@@ -22,8 +22,7 @@ Partial Class BloodBank_PendingReturnedBags
                 clear()
             Catch Ex As Exception
 
-                Dim objGenFunction = New GenFunction
-                objGenFunction.AddToLogFile("Method : " & MethodBase.GetCurrentMethod().Name & " , Exception: " & Ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl() & "", Ex, "", "")
+                objGenFun.AddToLogFile("Method : " & MethodBase.GetCurrentMethod().Name & " , Exception: " & Ex.Message & " Exception Path : " & HttpContext.Current.Request.RawUrl() & "", Ex, "", "")
 
             End Try
         End If
@@ -45,23 +44,23 @@ Partial Class BloodBank_PendingReturnedBags
 
     Private Sub fillrepNothing()
 
-        Dim dtdoctor As New DataTable
+        Dim dtEmpty As New DataTable
 
-        dtdoctor.Columns.Add("Sl#")
-        dtdoctor.Columns.Add("Bag No")
-        dtdoctor.Columns.Add("Status")
-        dtdoctor.Columns.Add("Thawing Time")
-        dtdoctor.Columns.Add("Remarks")
-        Rptlist.DataSource = dtdoctor
+        dtEmpty.Columns.Add("Sl#")
+        dtEmpty.Columns.Add("Bag No")
+        dtEmpty.Columns.Add("Status")
+        dtEmpty.Columns.Add("Thawing Time")
+        dtEmpty.Columns.Add("Remarks")
+        Rptlist.DataSource = dtEmpty
         Rptlist.DataBind()
     End Sub
     Private Sub FillRepeater()
         Dim objDtl As New BloodBankBLL
-        Dim dtBookingDetails As New DataTable
+        Dim dtReturnedBags As DataTable
         Try
-            dtBookingDetails = objDtl.GetBloodBagRetDetl()
-            If (dtBookingDetails.Rows.Count > 0) Then
-                Rptlist.DataSource = dtBookingDetails
+            dtReturnedBags = objDtl.GetBloodBagRetDetl()
+            If (dtReturnedBags.Rows.Count > 0) Then
+                Rptlist.DataSource = dtReturnedBags
                 Rptlist.DataBind()
             Else
                 ' An empty result binds an empty table with the display columns instead.
@@ -87,9 +86,7 @@ Partial Class BloodBank_PendingReturnedBags
     Private Sub saveRemarks()
         Dim objDtl As New BloodBankBLL
         Dim ObjPenTrans As BloodBankPendinReturnedBagDTO
-        Dim dtdepoBook As New DataTable
         Dim rowseffect As Boolean = False
-        Dim objGenFunction As New GenFunction
         Dim status As String
         ObjPenTrans = New BloodBankPendinReturnedBagDTO
         Try
@@ -132,12 +129,12 @@ Partial Class BloodBank_PendingReturnedBags
             If Len(Trim(hidLabTech.Value)) > 0 Then
                 rowseffect = objDtl.UpdatePendingBagRemarks(ObjPenTrans)
             Else
-                objGenFunction.RunScript(Me, "ShowError('Warning','Please select received person from the list ');", True)
+                objGenFun.RunScript(Me, "ShowError('Warning','Please select received person from the list ');", True)
                 Exit Sub
             End If
 
             If rowseffect Then
-                objGenFunction.RunScript(Me, "ShowError('Info','Updated Successfully ');", True)
+                objGenFun.RunScript(Me, "ShowError('Info','Updated Successfully ');", True)
                 ' Closing the popup before refilling lets the refreshed list drop the saved bag.
                 divRemarks.Visible = False
                 RunScript("$('#divOverlaymsg').hide();", True)
