@@ -195,7 +195,7 @@ Namespace ASP
         Public Sub __DataBind__control13(ByVal sender As Object, ByVal e As EventArgs)
             Dim item As RepeaterItem
             Dim literal As DataBoundLiteralControl = CType(sender, DataBoundLiteralControl)
-            item = CType(CObj(literal.BindingContainer), RepeaterItem)
+            item = CType(literal.BindingContainer, RepeaterItem)
             literal.SetDataBoundString(0, Convert.ToString(item.ItemIndex + 1, CultureInfo.CurrentCulture))
             literal.SetDataBoundString(1, HttpUtility.HtmlEncode(Convert.ToString(item.DataItem("BCSD_FINALBAGNO"), CultureInfo.CurrentCulture)))
         End Sub
@@ -213,7 +213,7 @@ Namespace ASP
         Public Sub __DataBinding__control14(ByVal sender As Object, ByVal e As EventArgs)
             Dim item As RepeaterItem
             Dim hidden As HtmlInputHidden = CType(sender, HtmlInputHidden)
-            item = CType(CObj(hidden.BindingContainer), RepeaterItem)
+            item = CType(hidden.BindingContainer, RepeaterItem)
             hidden.Value = Convert.ToString(item.DataItem("BRC_SLNO"), CultureInfo.CurrentCulture)
         End Sub
 
@@ -237,7 +237,7 @@ Namespace ASP
         Public Sub __DataBind__control15(ByVal sender As Object, ByVal e As EventArgs)
             Dim item As RepeaterItem
             Dim literal As DataBoundLiteralControl = CType(sender, DataBoundLiteralControl)
-            item = CType(CObj(literal.BindingContainer), RepeaterItem)
+            item = CType(literal.BindingContainer, RepeaterItem)
             literal.SetDataBoundString(0, HttpUtility.HtmlEncode(Convert.ToString(item.DataItem("BRC_STATUS"), CultureInfo.CurrentCulture)))
             literal.SetDataBoundString(1, Convert.ToString(IIf(item.DataItem("Status") = "SC", "", "style='display:none'"), CultureInfo.CurrentCulture))
             literal.SetDataBoundString(2, HttpUtility.HtmlEncode(Convert.ToString(item.DataItem("BRN_WASTAGEQTY"), CultureInfo.CurrentCulture)))
@@ -381,8 +381,7 @@ Namespace ASP
             drpstatus = dropDown
             dropDown.ApplyStyleSheetSkin(Me)
             dropDown.ID = "drpstatus"
-            Dim width As New Unit(92.0, UnitType.Percentage)
-            dropDown.Width = width
+            dropDown.Width = New Unit(92.0, UnitType.Percentage)
             __BuildControl__control17(dropDown.Items)
             Return dropDown
         End Function
